@@ -81,13 +81,13 @@ Public Class Form1
             フルパス名.Text = Listフルパス.Items(I)
 
             Dim BekNum As Integer
-            BekNum = フルパス名.Text.LastIndexOf("\")
+            BekNum = フルパス名.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
             ファイル名.Text = フルパス名.Text.Substring(BekNum + 1)
 
             作業用.Text = フルパス名.Text.Substring(0, フルパス名.Text.Length - ファイル名.Text.Length - 1)
 
             'Listネームから最後の\を抜き出す
-            BekNum = 作業用.Text.LastIndexOf("\")
+            BekNum = 作業用.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
             新ファイル名.Text = 作業用.Text.Substring(BekNum + 1) & "^" & ファイル名.Text
 
             '表示リスト
@@ -95,7 +95,7 @@ Public Class Form1
             List新ファイル.Items.Add(新ファイル名.Text)
 
             '新リスト
-            List新フルパス.Items.Add(作業用.Text & "\" & 新ファイル名.Text)
+            List新フルパス.Items.Add(作業用.Text & IO.Path.DirectorySeparatorChar & 新ファイル名.Text)
 
             '付加文字には現在のフォルダ名を仮に入れておく
             付加文字.Text = 作業用.Text.Substring(BekNum + 1)
@@ -110,7 +110,7 @@ Public Class Form1
                 Chk = True
             End If
             If 戻ファイル名.Text <> フルパス名.Text Then
-                List戻フルパス.Items.Add(作業用.Text & "\" & 戻ファイル名.Text)
+                List戻フルパス.Items.Add(作業用.Text & IO.Path.DirectorySeparatorChar & 戻ファイル名.Text)
             Else
                 ' A placeholder keeps List戻フルパス aligned by index with Listフルパス and List新フルパス.
                 ' Every rename loop pairs the lists by position.
@@ -154,7 +154,7 @@ Public Class Form1
                     フルパス名.Text = List戻フルパス.Items(I)
 
                     Dim BekNum As Integer
-                    BekNum = フルパス名.Text.LastIndexOf("\")
+                    BekNum = フルパス名.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
                     ファイル名.Text = フルパス名.Text.Substring(BekNum + 1)
 
                     Listファイル.Items.Add(ファイル名.Text)
@@ -214,7 +214,7 @@ Public Class Form1
             フルパス名.Text = Listフルパス.Items(I)
 
             Dim BekNum As Integer
-            BekNum = フルパス名.Text.LastIndexOf("\")
+            BekNum = フルパス名.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
             ファイル名.Text = フルパス名.Text.Substring(BekNum + 1)
 
             作業用.Text = フルパス名.Text.Substring(0, フルパス名.Text.Length - ファイル名.Text.Length - 1)
@@ -223,14 +223,14 @@ Public Class Form1
             List新ファイル.Items.Add(新ファイル名.Text)
 
             '新リスト
-            List新フルパス.Items.Add(作業用.Text & "\" & 新ファイル名.Text)
+            List新フルパス.Items.Add(作業用.Text & IO.Path.DirectorySeparatorChar & 新ファイル名.Text)
 
             '元に戻せるようにLIST(戻フルパス)を作っておく。
             BekNum = フルパス名.Text.LastIndexOf("^")
             戻ファイル名.Text = フルパス名.Text.Substring(BekNum + 1)
 
             If 戻ファイル名.Text <> フルパス名.Text Then
-                List戻フルパス.Items.Add(作業用.Text & "\" & 戻ファイル名.Text)
+                List戻フルパス.Items.Add(作業用.Text & IO.Path.DirectorySeparatorChar & 戻ファイル名.Text)
             Else
                 List戻フルパス.Items.Add("^がないので戻せない。（戻す必要がない。）")
             End If
