@@ -86,8 +86,8 @@ Public Class Form1
 
             作業用.Text = フルパス名.Text.Substring(0, フルパス名.Text.Length - ファイル名.Text.Length - 1)
 
-            'Listネームから最後の\を抜き出す
-            BekNum = 作業用.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
+            'Listネームから最後の\（ドライブのルートでは:）を抜き出す
+            BekNum = 作業用.Text.LastIndexOfAny({IO.Path.DirectorySeparatorChar, IO.Path.VolumeSeparatorChar})
             新ファイル名.Text = 作業用.Text.Substring(BekNum + 1) & "^" & ファイル名.Text
 
             '表示リスト
@@ -101,15 +101,15 @@ Public Class Form1
             付加文字.Text = 作業用.Text.Substring(BekNum + 1)
 
             '元に戻せるようにLIST(戻フルパス)を作っておく。     
-            BekNum = フルパス名.Text.LastIndexOf("^")
-            戻ファイル名.Text = フルパス名.Text.Substring(BekNum + 1)
-            ' LastIndexOf returns -1 when the path has no caret, so Substring(0) gives back the
-            ' whole path. Equality therefore means "no caret", and a single such file makes Chk
+            BekNum = ファイル名.Text.LastIndexOf("^")
+            戻ファイル名.Text = ファイル名.Text.Substring(BekNum + 1)
+            ' LastIndexOf returns -1 when the file name has no caret, so Substring(0) gives back the
+            ' whole name. Equality therefore means "no caret", and a single such file makes Chk
             ' True and suppresses the restore prompt.
-            If 戻ファイル名.Text = フルパス名.Text Then
+            If 戻ファイル名.Text = ファイル名.Text Then
                 Chk = True
             End If
-            If 戻ファイル名.Text <> フルパス名.Text Then
+            If 戻ファイル名.Text <> ファイル名.Text Then
                 List戻フルパス.Items.Add(作業用.Text & IO.Path.DirectorySeparatorChar & 戻ファイル名.Text)
             Else
                 ' A placeholder keeps List戻フルパス aligned by index with Listフルパス and List新フルパス.
@@ -226,10 +226,10 @@ Public Class Form1
             List新フルパス.Items.Add(作業用.Text & IO.Path.DirectorySeparatorChar & 新ファイル名.Text)
 
             '元に戻せるようにLIST(戻フルパス)を作っておく。
-            BekNum = フルパス名.Text.LastIndexOf("^")
-            戻ファイル名.Text = フルパス名.Text.Substring(BekNum + 1)
+            BekNum = ファイル名.Text.LastIndexOf("^")
+            戻ファイル名.Text = ファイル名.Text.Substring(BekNum + 1)
 
-            If 戻ファイル名.Text <> フルパス名.Text Then
+            If 戻ファイル名.Text <> ファイル名.Text Then
                 List戻フルパス.Items.Add(作業用.Text & IO.Path.DirectorySeparatorChar & 戻ファイル名.Text)
             Else
                 List戻フルパス.Items.Add("^がないので戻せない。（戻す必要がない。）")

@@ -124,6 +124,10 @@ Public Class Form1Tests
         Assert.Equal(2, Items("Listファイル").Length)
         Click("確認") ' 選択 can be clicked again only after the preview
 
+        Click("フォルダ選択", Choose(Folder("Old^Trip", "a.txt"))) ' a caret in the folder's path alone
+        Assert.Equal({"Old^Trip^a.txt"}, Items("List新ファイル"))
+        Click("確認")
+
         Dim trip = Folder("Trip", "Trip^a.txt")
         Click("フォルダ選択", Choose(trip), Press("No"))
         Assert.Equal({"Trip^a.txt"}, OnDisk(trip))
