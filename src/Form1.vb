@@ -22,7 +22,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles フォルダ選択.Click
+    Private Sub フォルダ選択_Click(sender As Object, e As EventArgs) Handles フォルダ選択.Click
         Dim Chk As Boolean = False
         Timer1.Enabled = False
         付加文字.Text = ""
@@ -187,7 +187,7 @@ Public Class Form1
 
     End Sub
     'リスト作成
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles 確認.Click
+    Private Sub 確認_Click(sender As Object, e As EventArgs) Handles 確認.Click
 
         ' The timer keeps the two visible lists scrolled together while the preview is shown.
         Timer1.Interval = 50
@@ -238,7 +238,7 @@ Public Class Form1
         Next
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles 実行.Click
+    Private Sub 実行_Click(sender As Object, e As EventArgs) Handles 実行.Click
 
         フォルダ選択.Enabled = True
         確認.Enabled = False
@@ -259,7 +259,7 @@ Public Class Form1
     ''' <summary>
     ''' Only the preview is cleared. Listフルパス is kept so 確認 can rebuild from the edited text.
     ''' </summary>
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles キャンセル.Click
+    Private Sub キャンセル_Click(sender As Object, e As EventArgs) Handles キャンセル.Click
         付加文字.Visible = True
         付加文字.Enabled = True
         List新ファイル.Items.Clear()
@@ -270,7 +270,7 @@ Public Class Form1
         キャンセル.Enabled = False
 
     End Sub
-    Private Sub Button1_Click_2(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim msg As New System.Text.StringBuilder()
 
 
