@@ -80,15 +80,15 @@ Public Class Form1
             'Listネームに取り込んだフルパスのファイル名を破棄してフォルダ名を取得
             フルパス名.Text = Listフルパス.Items(I)
 
-            Dim BekNum As Integer
-            BekNum = フルパス名.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
-            ファイル名.Text = フルパス名.Text.Substring(BekNum + 1)
+            Dim SepIndex As Integer
+            SepIndex = フルパス名.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
+            ファイル名.Text = フルパス名.Text.Substring(SepIndex + 1)
 
             作業用.Text = フルパス名.Text.Substring(0, フルパス名.Text.Length - ファイル名.Text.Length - 1)
 
             'Listネームから最後の\（ドライブのルートでは:）を抜き出す
-            BekNum = 作業用.Text.LastIndexOfAny({IO.Path.DirectorySeparatorChar, IO.Path.VolumeSeparatorChar})
-            新ファイル名.Text = 作業用.Text.Substring(BekNum + 1) & "^" & ファイル名.Text
+            SepIndex = 作業用.Text.LastIndexOfAny({IO.Path.DirectorySeparatorChar, IO.Path.VolumeSeparatorChar})
+            新ファイル名.Text = 作業用.Text.Substring(SepIndex + 1) & "^" & ファイル名.Text
 
             '表示リスト
             Listファイル.Items.Add(ファイル名.Text)
@@ -98,11 +98,11 @@ Public Class Form1
             List新フルパス.Items.Add(作業用.Text & IO.Path.DirectorySeparatorChar & 新ファイル名.Text)
 
             '付加文字には現在のフォルダ名を仮に入れておく
-            付加文字.Text = 作業用.Text.Substring(BekNum + 1)
+            付加文字.Text = 作業用.Text.Substring(SepIndex + 1)
 
             '元に戻せるようにLIST(戻フルパス)を作っておく。     
-            BekNum = ファイル名.Text.LastIndexOf("^")
-            戻ファイル名.Text = ファイル名.Text.Substring(BekNum + 1)
+            SepIndex = ファイル名.Text.LastIndexOf("^")
+            戻ファイル名.Text = ファイル名.Text.Substring(SepIndex + 1)
             ' LastIndexOf returns -1 when the file name has no caret, so Substring(0) gives back the
             ' whole name. Equality therefore means "no caret", and a single such file makes Chk
             ' True and suppresses the restore prompt.
@@ -153,9 +153,9 @@ Public Class Form1
                     'Listネームに取り込んだフルパスのファイル名を破棄してフォルダ名を取得
                     フルパス名.Text = List戻フルパス.Items(I)
 
-                    Dim BekNum As Integer
-                    BekNum = フルパス名.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
-                    ファイル名.Text = フルパス名.Text.Substring(BekNum + 1)
+                    Dim SepIndex As Integer
+                    SepIndex = フルパス名.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
+                    ファイル名.Text = フルパス名.Text.Substring(SepIndex + 1)
 
                     Listファイル.Items.Add(ファイル名.Text)
 
@@ -213,9 +213,9 @@ Public Class Form1
             'Listネームに取り込んだフルパスのファイル名を破棄してフォルダ名を取得
             フルパス名.Text = Listフルパス.Items(I)
 
-            Dim BekNum As Integer
-            BekNum = フルパス名.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
-            ファイル名.Text = フルパス名.Text.Substring(BekNum + 1)
+            Dim SepIndex As Integer
+            SepIndex = フルパス名.Text.LastIndexOf(IO.Path.DirectorySeparatorChar)
+            ファイル名.Text = フルパス名.Text.Substring(SepIndex + 1)
 
             作業用.Text = フルパス名.Text.Substring(0, フルパス名.Text.Length - ファイル名.Text.Length - 1)
 
@@ -226,8 +226,8 @@ Public Class Form1
             List新フルパス.Items.Add(作業用.Text & IO.Path.DirectorySeparatorChar & 新ファイル名.Text)
 
             '元に戻せるようにLIST(戻フルパス)を作っておく。
-            BekNum = ファイル名.Text.LastIndexOf("^")
-            戻ファイル名.Text = ファイル名.Text.Substring(BekNum + 1)
+            SepIndex = ファイル名.Text.LastIndexOf("^")
+            戻ファイル名.Text = ファイル名.Text.Substring(SepIndex + 1)
 
             If 戻ファイル名.Text <> ファイル名.Text Then
                 List戻フルパス.Items.Add(作業用.Text & IO.Path.DirectorySeparatorChar & 戻ファイル名.Text)
