@@ -77,7 +77,7 @@ Public Class Form1
         ' 新ファイル名 is "Trip^a.jpg".
         For I = 0 To Listフルパス.Items.Count - 1
 
-            'Listネームに取り込んだフルパスのファイル名を破棄してフォルダ名を取得
+            'Listフルパスに取り込んだフルパスのファイル名を破棄してフォルダ名を取得
             フルパス名.Text = Listフルパス.Items(I)
 
             Dim SepIndex As Integer
@@ -86,7 +86,7 @@ Public Class Form1
 
             作業用.Text = フルパス名.Text.Substring(0, フルパス名.Text.Length - ファイル名.Text.Length - 1)
 
-            'Listネームから最後の\（ドライブのルートでは:）を抜き出す
+            '作業用から最後の\（ドライブのルートでは:）を抜き出す
             SepIndex = 作業用.Text.LastIndexOfAny({IO.Path.DirectorySeparatorChar, IO.Path.VolumeSeparatorChar})
             新ファイル名.Text = 作業用.Text.Substring(SepIndex + 1) & "^" & ファイル名.Text
 
@@ -150,7 +150,7 @@ Public Class Form1
                 Listファイル.Items.Clear()
                 For I = 0 To List戻フルパス.Items.Count - 1
 
-                    'Listネームに取り込んだフルパスのファイル名を破棄してフォルダ名を取得
+                    'List戻フルパスに取り込んだフルパスのファイル名を破棄してフォルダ名を取得
                     フルパス名.Text = List戻フルパス.Items(I)
 
                     Dim SepIndex As Integer
@@ -210,7 +210,7 @@ Public Class Form1
         ' "^a.jpg".
         For I = 0 To Listフルパス.Items.Count - 1
 
-            'Listネームに取り込んだフルパスのファイル名を破棄してフォルダ名を取得
+            'Listフルパスに取り込んだフルパスのファイル名を破棄してフォルダ名を取得
             フルパス名.Text = Listフルパス.Items(I)
 
             Dim SepIndex As Integer
